@@ -193,6 +193,16 @@ Friend Module Harness
         End SyncLock
     End Function
 
+    ''' <summary>Waits until what the machine's end has received ends with the given text, and returns it.</summary>
+    Public Function ReceivedUntil(ByVal ending As String) As String
+        Dim got As String = ""
+        WaitFor(Function()
+                    got &= Received()
+                    Return got.EndsWith(ending)
+                End Function)
+        Return got
+    End Function
+
     Public Function Queue() As String()
         Dim q As New XmlDocument
         q.Load(AppDataFolder() & "Queue.xml")
@@ -206,6 +216,7 @@ Friend Module Harness
     End Function
 
     Public Function NcFile(ByVal name As String, ByVal lines As Integer) As String
+        Start()
         Dim p As String = Path.Combine(NcDir, name)
         File.WriteAllLines(p, Enumerable.Range(1, lines).Select(Function(i) "N" & i & " G01 X" & i))
         Return p

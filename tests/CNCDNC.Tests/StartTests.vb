@@ -12,3 +12,52 @@ Public Class StartTests
     End Sub
 
 End Class
+
+Public Class LicenceTests
+
+    <Fact>
+    Public Sub ValidateLicenseRefusesMissingAndExpiredDemoAndCountsDaysLeft()
+        Harness.Start()
+        Dim msg As String = ""
+        Dim made As Date = File.GetLastWriteTime(LicenseFile)
+        File.Move(LicenseFile, LicenseFile & ".away")
+        Try
+            Assert.False(CNCDNC.Licensing.ValidateLicense("", msg))
+            Assert.Equal("License File Not Found!  Contact your vendor for support!", msg)
+        Finally
+            File.Move(LicenseFile & ".away", LicenseFile)
+        End Try
+        File.SetLastWriteTime(LicenseFile, Now.AddDays(-40))
+        Try
+            Assert.False(CNCDNC.Licensing.ValidateLicense("", msg))
+            Assert.Equal("30 Day Demo has Expired!  Contact your vendor for an Activation Code!", msg)
+        Finally
+            File.SetLastWriteTime(LicenseFile, made)
+        End Try
+        File.SetLastWriteTime(LicenseFile, Now.AddDays(-10))
+        Try
+            Assert.True(CNCDNC.Licensing.ValidateLicense("", msg))
+            Assert.StartsWith("20 Days Left until Demo expires!", msg)
+        Finally
+            File.SetLastWriteTime(LicenseFile, made)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub InstallHelperMakesFolderAndLicenceFileAndKeepsAnExistingOne()
+        Harness.Start()
+        Assert.True(Directory.Exists(CompanyDir))
+        File.Move(LicenseFile, LicenseFile & ".away")
+        Try
+            Assert.Contains("not supported", Harness.Install())
+            Assert.Equal("1024", File.ReadAllText(LicenseFile).Trim())
+            File.WriteAllText(LicenseFile, "kept")
+            Harness.Install()
+            Assert.Equal("kept", File.ReadAllText(LicenseFile))
+        Finally
+            File.Delete(LicenseFile)
+            File.Move(LicenseFile & ".away", LicenseFile)
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,67 @@
+Public Class DialogTests
+
+    Private Function Settings(ByVal m As CNCDNC.Main) As CNCDNC.COMSetup
+        Later(Sub() m.mnSettings.PerformClick())
+        Return Dialog(Of CNCDNC.COMSetup)()
+    End Function
+
+    <Fact>
+    Public Sub SettingsShowStoredValuesAndSaveChanges()
+        Dim m As CNCDNC.Main = Open("COMEOBDelay", "250")
+        Dim s As CNCDNC.COMSetup = Settings(m)
+        Assert.Equal(NcDir, Ui(Function() s.txtPath.Text))
+        Assert.Equal(250D, Ui(Function() s.nudEOBDelay.Value))
+        Assert.Equal("Xon/Xoff", Ui(Function() s.cbHandshake.Text))
+        Ui(Sub() s.nudEOBDelay.Value = 500)
+        Later(Sub() s.btnSave.PerformClick())
+        Answer(DialogResult.Yes)
+        WaitFor(Function() Setting("COMEOBDelay") = "500")
+        ' The port list holds no COM number under Linux, so the port that was saved can't be opened.
+        Answer(DialogResult.OK)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsRefuseEmptyOrMissingProductionPath()
+        Dim s As CNCDNC.COMSetup = Settings(Open())
+        Ui(Sub()
+               s.nudEOBDelay.Value = 700
+               s.txtPath.Text = ""
+           End Sub)
+        Later(Sub() s.btnSave.PerformClick())
+        Answer(DialogResult.Yes)
+        Assert.Equal("Production NC File Path is required!", Answer(DialogResult.OK))
+        Ui(Sub() s.txtPath.Text = Path.Combine(Work, "missing"))
+        Later(Sub() s.btnSave.PerformClick())
+        Answer(DialogResult.Yes)
+        Assert.Equal("Production NC File Path does Not Exist!", Answer(DialogResult.OK))
+        Assert.Equal("0", Setting("COMEOBDelay"))
+        Ui(Sub() s.btnCancel.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub LicenceDialogRefusesBadCodesAndSavesNothing()
+        Dim m As CNCDNC.Main = Open()
+        Later(Sub() m.mnuLicense.PerformClick())
+        Dim f As CNCDNC.frmLicensing = Dialog(Of CNCDNC.frmLicensing)()
+        Assert.Contains("Days Left", Ui(Function() f.txtProductStatus.Text))
+        For Each code As String In {"", "X12", "LXYZ", "L1234"}
+            Ui(Sub() f.txtActCode.Text = code)
+            Later(Sub() f.btnSave.PerformClick())
+            Assert.Equal(If(code = "", "Activation Code Required!", "Invalide Activation Code!"), Answer(DialogResult.OK))
+        Next
+        Assert.Equal("", Setting("lcode"))
+        Ui(Sub() f.btnCancel.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsVersionAndCopyrightAndClosesOnOk()
+        Dim m As CNCDNC.Main = Open()
+        Later(Sub() m.MenuItem2.PerformClick())
+        Dim a As CNCDNC.frmAbout = Dialog(Of CNCDNC.frmAbout)()
+        Assert.Equal(CNCDNC.Data.APP_VERSION, Ui(Function() a.lblVersion.Text))
+        Assert.Equal(CNCDNC.Data.APP_COPYR, Ui(Function() a.lblCopyright.Text))
+        Ui(Sub() a.btnOK.PerformClick())
+        WaitFor(Function() Not Ui(Function() a.Visible))
+    End Sub
+
+End Class
