@@ -5,6 +5,13 @@ Public Class DialogTests
         Return Dialog(Of CNCDNC.COMSetup)()
     End Function
 
+    ''' <summary>Saves, says Yes to the warning, and returns the refusal that follows.</summary>
+    Private Function SaveRefused(ByVal s As CNCDNC.COMSetup) As String
+        Later(Sub() s.btnSave.PerformClick())
+        Answer(DialogResult.Yes)
+        Return Answer(DialogResult.OK)
+    End Function
+
     <Fact>
     Public Sub SettingsShowStoredValuesAndSaveChanges()
         Dim m As CNCDNC.Main = Open("COMEOBDelay", "250")
@@ -27,13 +34,9 @@ Public Class DialogTests
                s.nudEOBDelay.Value = 700
                s.txtPath.Text = ""
            End Sub)
-        Later(Sub() s.btnSave.PerformClick())
-        Answer(DialogResult.Yes)
-        Assert.Equal("Production NC File Path is required!", Answer(DialogResult.OK))
+        Assert.Equal("Production NC File Path is required!", SaveRefused(s))
         Ui(Sub() s.txtPath.Text = Path.Combine(Work, "missing"))
-        Later(Sub() s.btnSave.PerformClick())
-        Answer(DialogResult.Yes)
-        Assert.Equal("Production NC File Path does Not Exist!", Answer(DialogResult.OK))
+        Assert.Equal("Production NC File Path does Not Exist!", SaveRefused(s))
         Assert.Equal("0", Setting("COMEOBDelay"))
         Ui(Sub() s.btnCancel.PerformClick())
     End Sub

@@ -15,11 +15,21 @@ End Class
 
 Public Class LicenceTests
 
+    ''' <summary>Validates with a licence file made the given number of days ago, then gives the file its date back.</summary>
+    Private Function Aged(ByVal days As Integer, ByRef msg As String) As Boolean
+        Dim made As Date = File.GetLastWriteTime(LicenseFile)
+        File.SetLastWriteTime(LicenseFile, Now.AddDays(-days))
+        Try
+            Return CNCDNC.Licensing.ValidateLicense("", msg)
+        Finally
+            File.SetLastWriteTime(LicenseFile, made)
+        End Try
+    End Function
+
     <Fact>
     Public Sub ValidateLicenseRefusesMissingAndExpiredDemoAndCountsDaysLeft()
         Harness.Start()
         Dim msg As String = ""
-        Dim made As Date = File.GetLastWriteTime(LicenseFile)
         File.Move(LicenseFile, LicenseFile & ".away")
         Try
             Assert.False(CNCDNC.Licensing.ValidateLicense("", msg))
@@ -27,20 +37,10 @@ Public Class LicenceTests
         Finally
             File.Move(LicenseFile & ".away", LicenseFile)
         End Try
-        File.SetLastWriteTime(LicenseFile, Now.AddDays(-40))
-        Try
-            Assert.False(CNCDNC.Licensing.ValidateLicense("", msg))
-            Assert.Equal("30 Day Demo has Expired!  Contact your vendor for an Activation Code!", msg)
-        Finally
-            File.SetLastWriteTime(LicenseFile, made)
-        End Try
-        File.SetLastWriteTime(LicenseFile, Now.AddDays(-10))
-        Try
-            Assert.True(CNCDNC.Licensing.ValidateLicense("", msg))
-            Assert.StartsWith("20 Days Left until Demo expires!", msg)
-        Finally
-            File.SetLastWriteTime(LicenseFile, made)
-        End Try
+        Assert.False(Aged(40, msg))
+        Assert.Equal("30 Day Demo has Expired!  Contact your vendor for an Activation Code!", msg)
+        Assert.True(Aged(10, msg))
+        Assert.StartsWith("20 Days Left until Demo expires!", msg)
     End Sub
 
     <Fact>

@@ -6,6 +6,16 @@ Public Class TransferTests
         Return m
     End Function
 
+    ''' <summary>Queues and sends a long file, and pauses it with XOFF once its first line is out.</summary>
+    Private Function PausedSend(ByVal name As String) As CNCDNC.Main
+        NcFile(name & ".NC", 300)
+        Dim m As CNCDNC.Main = Queued(name)
+        Ui(Sub() m.btnSend.PerformClick())
+        ReceivedUntil(vbCr)
+        MachineSends(Chr(19))
+        Return m
+    End Function
+
     <Fact>
     Public Sub SendDeliversEachLineWithEobAndLeavesQueue()
         NcFile("T1.NC", 3)
@@ -18,11 +28,7 @@ Public Class TransferTests
 
     <Fact>
     Public Sub XoffPausesSendAndXonResumes()
-        NcFile("X1.NC", 300)
-        Dim m As CNCDNC.Main = Queued("X1")
-        Ui(Sub() m.btnSend.PerformClick())
-        ReceivedUntil(vbCr)
-        MachineSends(Chr(19))
+        Dim m As CNCDNC.Main = PausedSend("X1")
         Threading.Thread.Sleep(500)
         Received()
         Threading.Thread.Sleep(1000)
@@ -43,11 +49,7 @@ Public Class TransferTests
 
     <Fact>
     Public Sub WhileSendingExitAndDeleteAreRefusedAndCancelMarksAborted()
-        NcFile("C1.NC", 300)
-        Dim m As CNCDNC.Main = Queued("C1")
-        Ui(Sub() m.btnSend.PerformClick())
-        ReceivedUntil(vbCr)
-        MachineSends(Chr(19))
+        Dim m As CNCDNC.Main = PausedSend("C1")
         Later(Sub() m.MenuItem1.PerformClick())
         Assert.Equal("Caonnot Exit Application while Transfer In Progress!", Answer(DialogResult.OK))
         Assert.True(Ui(Function() m.Visible))
