@@ -86,13 +86,13 @@ Namespace AxMSCommLib
                 If value = PortOpen Then Exit Property
                 If value Then
                     Dim szName As String = "COM" & CommPort
-                    mReader = New FileStream(szName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
-                    mWriter = New FileStream(szName, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
-                    mOutQueue = New BlockingCollection(Of Byte())
+                    Dim reader As New FileStream(szName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+                    Dim writer As New FileStream(szName, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
+                    Dim queue As New BlockingCollection(Of Byte())
+                    mReader = reader
+                    mWriter = writer
+                    mOutQueue = queue
                     If Not IsHandleCreated Then CreateHandle()
-                    Dim reader As FileStream = mReader
-                    Dim writer As FileStream = mWriter
-                    Dim queue As BlockingCollection(Of Byte()) = mOutQueue
                     StartThread(Sub() ReadLoop(reader))
                     StartThread(Sub() WriteLoop(writer, queue))
                     mCTS = CTSHolding
