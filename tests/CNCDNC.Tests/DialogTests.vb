@@ -1,8 +1,9 @@
 Public Class DialogTests
 
-    Private Function Settings(ByVal m As CNCDNC.Main) As CNCDNC.COMSetup
-        Later(Sub() m.mnSettings.PerformClick())
-        Return Dialog(Of CNCDNC.COMSetup)()
+    ''' <summary>Clicks a menu item and returns the dialog it opens.</summary>
+    Private Function Opened(Of T As Form)(ByVal item As MenuItem) As T
+        Later(Sub() item.PerformClick())
+        Return Dialog(Of T)()
     End Function
 
     ''' <summary>Saves, says Yes to the warning, and returns the refusal that follows.</summary>
@@ -15,7 +16,7 @@ Public Class DialogTests
     <Fact>
     Public Sub SettingsShowStoredValuesAndSaveChanges()
         Dim m As CNCDNC.Main = Open("COMEOBDelay", "250")
-        Dim s As CNCDNC.COMSetup = Settings(m)
+        Dim s As CNCDNC.COMSetup = Opened(Of CNCDNC.COMSetup)(m.mnSettings)
         Assert.Equal(NcDir, Ui(Function() s.txtPath.Text))
         Assert.Equal(250D, Ui(Function() s.nudEOBDelay.Value))
         Assert.Equal("Xon/Xoff", Ui(Function() s.cbHandshake.Text))
@@ -29,7 +30,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub SettingsRefuseEmptyOrMissingProductionPath()
-        Dim s As CNCDNC.COMSetup = Settings(Open())
+        Dim s As CNCDNC.COMSetup = Opened(Of CNCDNC.COMSetup)(Open().mnSettings)
         Ui(Sub()
                s.nudEOBDelay.Value = 700
                s.txtPath.Text = ""
@@ -44,8 +45,7 @@ Public Class DialogTests
     <Fact>
     Public Sub LicenceDialogRefusesBadCodesAndSavesNothing()
         Dim m As CNCDNC.Main = Open()
-        Later(Sub() m.mnuLicense.PerformClick())
-        Dim f As CNCDNC.frmLicensing = Dialog(Of CNCDNC.frmLicensing)()
+        Dim f As CNCDNC.frmLicensing = Opened(Of CNCDNC.frmLicensing)(m.mnuLicense)
         Assert.Contains("Days Left", Ui(Function() f.txtProductStatus.Text))
         For Each code As String In {"", "X12", "LXYZ", "L1234"}
             Ui(Sub() f.txtActCode.Text = code)
@@ -59,8 +59,7 @@ Public Class DialogTests
     <Fact>
     Public Sub AboutShowsVersionAndCopyrightAndClosesOnOk()
         Dim m As CNCDNC.Main = Open()
-        Later(Sub() m.MenuItem2.PerformClick())
-        Dim a As CNCDNC.frmAbout = Dialog(Of CNCDNC.frmAbout)()
+        Dim a As CNCDNC.frmAbout = Opened(Of CNCDNC.frmAbout)(m.MenuItem2)
         Assert.Equal(CNCDNC.Data.APP_VERSION, Ui(Function() a.lblVersion.Text))
         Assert.Equal(CNCDNC.Data.APP_COPYR, Ui(Function() a.lblCopyright.Text))
         Ui(Sub() a.btnOK.PerformClick())

@@ -52,9 +52,9 @@ Friend Module Harness
         Return msg
     End Function
 
-    ''' <summary>Starts CNCDNC.exe once, on fresh app data, and returns the open main window.</summary>
-    Public Function Start() As CNCDNC.Main
-        If mStarted Then Return mMain
+    ''' <summary>Starts CNCDNC.exe once, on fresh app data.</summary>
+    Public Sub Start()
+        If mStarted Then Exit Sub
         mStarted = True
         If Directory.Exists(Work) Then Directory.Delete(Work, True)
         Directory.CreateDirectory(NcDir)
@@ -96,8 +96,7 @@ Friend Module Harness
             String.Join(",", mMain.LVFile.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)),
             mMain.LVQueue.Items.Count.ToString(), mMain.AxMSComm1.PortOpen.ToString(),
             String.Join(",", Directory.GetFiles(AppDataFolder()).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))})
-        Return mMain
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Closes the open main window and opens a new one on the default settings, the NC and receive
