@@ -76,6 +76,7 @@ Friend Module Harness
         Dim appData As String = Path.Combine(CompanyDir, "CNCDNC")
         If Directory.Exists(appData) Then Directory.Delete(appData, True)
         Dim ncDefault As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Sample Tooling Co", "CNCDNC", "1.50")
+        If Directory.Exists(ncDefault) Then Directory.Delete(ncDefault, True)
         Directory.CreateDirectory(ncDefault)
         File.WriteAllText(Path.Combine(ncDefault, "O0001.NC"), "O0001" & vbCrLf)
 
