@@ -205,13 +205,13 @@ Friend Module Harness
 
     Public Function Queue() As String()
         Dim q As New XmlDocument
-        q.Load(AppDataFolder() & "Queue.xml")
+        Ui(Sub() q.Load(AppDataFolder() & "Queue.xml"))
         Return q.SelectNodes("Queues/queue").Cast(Of XmlNode).Select(Function(n) n("QueueNo").InnerText & " " & Path.GetFileName(n("FileName").InnerText) & " " & n("Status").InnerText).ToArray()
     End Function
 
     Public Function Setting(ByVal name As String) As String
         Dim cfg As New XmlDocument
-        cfg.Load(AppDataFolder() & "Settings.xml")
+        Ui(Sub() cfg.Load(AppDataFolder() & "Settings.xml"))
         Return cfg.SelectSingleNode("config/" & name).InnerText
     End Function
 
