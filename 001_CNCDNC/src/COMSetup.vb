@@ -5,7 +5,7 @@ Public Class COMSetup
     Const HS_KANDT As Integer = 3 'K&T defined Handshaking Mode.  PRogress updates come in 4 character blocks.  See gKTProtocol in Data.vb
 
     Private Sub COMSetup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim Baud() As Integer = {300, 600, 1200, 2400, 4800, 9600, 14400, 19200, 28800, 38400, 57600, 115700, 230400}
+        Dim Baud() As Integer = {300, 600, 1200, 2400, 4800, 9600, 14400, 19200, 28800, 38400, 57600, 115200, 230400}
         Dim Parity() As String = {"Even", "Odd", "None"}
         Dim [Stop]() As Single = {1, 1.5, 2}
         Dim DataBit() As Integer = {4, 5, 6, 7, 8}
@@ -137,15 +137,16 @@ Public Class COMSetup
         ' globals changed while the file on disk keeps its old values.
         y = New XmlDocument
         y.Load(AppDataPath & CfgFName)
-        gCOMPort = cbPort.SelectedItem
+        ' An empty selection (a stored value not in its list) keeps the stored value.
+        If cbPort.SelectedIndex >= 0 Then gCOMPort = cbPort.SelectedItem
         ' Every config/... node must already exist in the file, because SelectSingleNode returns
         ' Nothing for a missing node and setting InnerText on it then throws.
         n = y.SelectSingleNode("config/COMPort")
         n.InnerText = gCOMPort
-        gCOMBaud = cbBaud.SelectedItem
-        gCOMParity = Mid(cbParity.SelectedItem, 1, 1)
-        gCOMData = cbData.SelectedItem
-        gCOMStop = cbStop.SelectedItem
+        If cbBaud.SelectedIndex >= 0 Then gCOMBaud = cbBaud.SelectedItem
+        If cbParity.SelectedIndex >= 0 Then gCOMParity = Mid(cbParity.SelectedItem, 1, 1)
+        If cbData.SelectedIndex >= 0 Then gCOMData = cbData.SelectedItem
+        If cbStop.SelectedIndex >= 0 Then gCOMStop = cbStop.SelectedItem
         ' Produces e.g. "9600,E,8,1".
         gCOMSettings = gCOMBaud.ToString & "," & gCOMParity & "," & gCOMData.ToString & "," & gCOMStop.ToString
         n = y.SelectSingleNode("config/COMSettings")

@@ -148,12 +148,13 @@ Public Class Main
 
         Dim fi As New IO.FileInfo(lblCOMFile.Text)
         msr = fi.OpenText
-        ' With hardware handshaking and CTS low, nothing is read or sent here; the CTS-raised
+        ' An empty file gives one empty line.
+        mSendLine = msr.ReadLine & ""
+        mSentLine = mSendLine
+        ' With hardware handshaking and CTS low, nothing is sent here; the CTS-raised
         ' event starts it. Otherwise the first character written here is what makes the control
         ' raise comEvSend.
         If (gCOMHandshaking <> 2 Or (gCOMHandshaking = 2 And AxMSComm1.CTSHolding)) Then
-            mSendLine = msr.ReadLine
-            mSentLine = mSendLine
             XmitFile()
         End If
     End Sub
@@ -259,6 +260,7 @@ Public Class Main
         Dim xnode As XmlNode
 
         tmrRcvFile.Enabled = False
+        tmrEOBDelay.Enabled = False
         lstXferData.Visible = False
         btnCancelXfer.Visible = False
         lblCOMFile.Visible = False
@@ -1059,7 +1061,7 @@ Public Class Main
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
         Try
             If (LVFile.Items.Count > 0) Then
-                Process.Start(gNCEditor, lblPath.Text & "\" & LVFile.SelectedItems(0).Text)
+                Process.Start(gNCEditor, """" & lblPath.Text & "\" & LVFile.SelectedItems(0).Text & """")
             Else
                 Process.Start(gNCEditor)
             End If

@@ -15,17 +15,19 @@ Public Class DialogTests
 
     <Fact>
     Public Sub SettingsShowStoredValuesAndSaveChanges()
-        Dim m As CNCDNC.Main = Open("COMEOBDelay", "250")
+        Dim m As CNCDNC.Main = Open("COMEOBDelay", "250", "COMSettings", "115200,N,8,1")
         Dim s As CNCDNC.COMSetup = Opened(Of CNCDNC.COMSetup)(m.mnSettings)
         Assert.Equal(NcDir, Ui(Function() s.txtPath.Text))
         Assert.Equal(250D, Ui(Function() s.nudEOBDelay.Value))
         Assert.Equal("Xon/Xoff", Ui(Function() s.cbHandshake.Text))
+        Assert.Equal("115200", Ui(Function() s.cbBaud.Text))
         Ui(Sub() s.nudEOBDelay.Value = 500)
         Later(Sub() s.btnSave.PerformClick())
         Answer(DialogResult.Yes)
         WaitFor(Function() Setting("COMEOBDelay") = "500")
-        ' The port list holds no COM number under Linux, so the port that was saved can't be opened.
-        Answer(DialogResult.OK)
+        ' The port list holds no COM number under Linux, so no port is selected: the stored one stays.
+        Assert.Equal("1", Setting("COMPort"))
+        Assert.Equal("115200,N,8,1", Setting("COMSettings"))
     End Sub
 
     <Fact>
