@@ -60,11 +60,11 @@ Public Class COMSetup
         For i = 0 To Handshaking.Length - 1
             cbHandshake.Items.Add(Handshaking(i))
         Next
-        ' With K&T on, the stored handshaking value is 1, so index 3 has to be forced here.
+        ' With K&T on, the stored handshaking value is 1, so index HS_KANDT has to be forced here.
         ' Otherwise the index is the stored code, so the list order must stay None=0, Xon/Xoff=1,
         ' RTS/CTS=2.
         If gKTProtocol Then
-            cbHandshake.SelectedIndex = 3 'Handshaking Settting really N/A
+            cbHandshake.SelectedIndex = HS_KANDT 'Handshaking Settting really N/A
         Else
             cbHandshake.SelectedIndex = gCOMHandshaking
         End If
@@ -151,10 +151,10 @@ Public Class COMSetup
         gCOMSettings = gCOMBaud.ToString & "," & gCOMParity & "," & gCOMData.ToString & "," & gCOMStop.ToString
         n = y.SelectSingleNode("config/COMSettings")
         n.InnerText = gCOMSettings
-        ' K&T is stored as handshaking 1 (RTS/CTS) with KTProtocol True. Load maps that pair back
+        ' K&T is stored as handshaking 1 (Xon/Xoff) with KTProtocol True. Load maps that pair back
         ' to list index 3.
         If (cbHandshake.SelectedIndex = HS_KANDT) Then
-            gCOMHandshaking = 1 'Set KISS File to RTS/CTS
+            gCOMHandshaking = HS_XONXOFF 'Set Handshaking to Xon/Xoff
             gKTProtocol = True 'and APPLY K&T Protocol
         Else
             gCOMHandshaking = cbHandshake.SelectedIndex

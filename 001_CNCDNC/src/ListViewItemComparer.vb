@@ -3,7 +3,7 @@ Friend Class ListViewItemComparer
     Private col As Integer
 
     Public Sub New()
-        col = 0
+        col = FVCOL_NAME
     End Sub
 
     Public Sub New(ByVal column As Integer)
@@ -14,10 +14,10 @@ Friend Class ListViewItemComparer
         ' Any column other than 0, 1 or 2 falls through and returns 0, so every pair compares
         ' equal.
         Select Case col
-            Case 0
+            Case FVCOL_NAME
                 'sort by name
                 Return String.Compare(CType(x, ListViewItem).SubItems(col).Text, CType(y, ListViewItem).SubItems(col).Text)
-            Case 1
+            Case FVCOL_MOD
                 'sort by date; we must convert the incoming values to a date for comparison
                 'on the other columns strings will do just fine
                 Dim xDate As Date = CType(CType(x, ListViewItem).SubItems(col).Text, Date)
@@ -32,7 +32,7 @@ Friend Class ListViewItemComparer
                     Return 1
                 End If
                 Return 0
-            Case 2
+            Case FVCOL_SIZE
                 'sort by size.  See comments for date sort.
                 Dim xLong As Long = CType(x, ListViewItem).SubItems(col).Text
                 Dim yLong As Long = CType(y, ListViewItem).SubItems(col).Text

@@ -98,8 +98,8 @@ Public Class Main
 
     ''' <summary>
     ''' Drops the line-end character that is not the EOB (CR when EOB is 10, LF when EOB is 13), and
-    ''' also Chr(18) and Chr(20). With any other EOB value, every character is dropped and the
-    ''' result is empty.
+    ''' also the tape start and end characters (18 and 20). With any other EOB value, every
+    ''' character is dropped and the result is empty.
     ''' </summary>
     Private Function DecodeLine(ByVal LineIn As String) As String
         Dim i As Integer
@@ -110,7 +110,7 @@ Public Class Main
         For i = 0 To LineIn.Length - 1
             ch = LineIn.Substring(i, 1)
             If ((gCOMEOB = 10 And ch <> Chr(13)) Or (gCOMEOB = 13 And ch <> Chr(10))) Then
-                If ((ch <> Chr(18)) And (ch <> Chr(20))) Then
+                If ((ch <> DNC_TAPESTRT) And (ch <> DNC_TAPEEND)) Then
                     szRet = szRet & ch
                 End If
             End If
@@ -129,7 +129,7 @@ Public Class Main
 
         gXonReceived = True
         lblComStatus.Text = COM_SEND
-        lblCOMFile.Text = LVQueue.SelectedItems(0).SubItems(1).Text
+        lblCOMFile.Text = LVQueue.SelectedItems(0).SubItems(QUECOL_FNAME).Text
         lblSendQNo.Text = LVQueue.SelectedItems(0).Text
         lstXferData.Items.Clear()
         lstXferData.Visible = True
@@ -154,7 +154,7 @@ Public Class Main
         ' With hardware handshaking and CTS low, nothing is sent here; the CTS-raised
         ' event starts it. Otherwise the first character written here is what makes the control
         ' raise comEvSend.
-        If (gCOMHandshaking <> 2 Or (gCOMHandshaking = 2 And AxMSComm1.CTSHolding)) Then
+        If (gCOMHandshaking <> HS_RTSCTS Or (gCOMHandshaking = HS_RTSCTS And AxMSComm1.CTSHolding)) Then
             XmitFile()
         End If
     End Sub
@@ -197,7 +197,7 @@ Public Class Main
             End If
         Else
             If (gKTProtocol = True) Then
-                AxMSComm1.Output = Chr(4) & Chr(20)
+                AxMSComm1.Output = Chr(4) & DNC_TAPEEND
             End If
             msr.Close()
 
@@ -684,7 +684,7 @@ Public Class Main
 
         mRcvBuf = ""
         mRcvLine = ""
-        Me.Text = "CNC*Dnc Version 1.50  (05/12/2015)"
+        Me.Text = "CNC*Dnc " & APP_VERSION
 
         'Check for serial ports!
         Dim portnames() As String = System.IO.Ports.SerialPort.GetPortNames()
@@ -801,7 +801,7 @@ Public Class Main
         UpdateFileList()
         ' The first UpdateFileList ran with no sorter, so the name sort is installed and applied
         ' here.
-        LVFile.ListViewItemSorter = New ListViewItemComparer(0)
+        LVFile.ListViewItemSorter = New ListViewItemComparer(FVCOL_NAME)
         LVFile.Sort()
 
         'Get Que entries and Add to Listview
@@ -920,7 +920,7 @@ Public Class Main
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         ' The entry being sent cannot be deleted.
-        If (LVQueue.SelectedItems(0).SubItems(2).Text = COM_SEND) Then
+        If (LVQueue.SelectedItems(0).SubItems(QUECOL_STATUS).Text = COM_SEND) Then
             MsgBox("Cannot Delete Entry While BUSY!")
             Exit Sub
         End If
@@ -1092,7 +1092,7 @@ Public Class Main
             LVQueue.Width = Panel1.Width - 32
             If (LVQueue.Columns.Count > 0) Then
                 ' At width 512 the file name column becomes 300 + 32 = 332.
-                LVQueue.Columns(1).Width = 300 + (Panel1.Width - 480)
+                LVQueue.Columns(QUECOL_FNAME).Width = 300 + (Panel1.Width - 480)
             End If
         End If
         ' The queue list leaves room for the button row below it.
@@ -1125,7 +1125,7 @@ Public Class Main
             LVFile.Width = Panel4.Width - 27
             If (LVFile.Columns.Count > 0) Then
                 ' At width 497 the name column becomes 145 + 27 = 172.
-                LVFile.Columns(0).Width = 145 + (Panel4.Width - 470)
+                LVFile.Columns(FVCOL_NAME).Width = 145 + (Panel4.Width - 470)
             End If
         End If
         LVFile.Height = Panel4.Height - LVFile.Top - (btnQue.Height * 2) - 48
@@ -1201,8 +1201,8 @@ Public Class Main
             ' XON or CTS branches below.
             Case MSCommLib.CommEventConstants.comEvSend
                 If (lblComStatus.Text <> COM_SEND) Then Exit Sub
-                If (gCOMHandshaking = 1 And Not (gXonReceived = True)) Then Exit Sub
-                If (gCOMHandshaking = 2 And AxMSComm1.CTSHolding = False) Then Exit Sub
+                If (gCOMHandshaking = HS_XONXOFF And Not (gXonReceived = True)) Then Exit Sub
+                If (gCOMHandshaking = HS_RTSCTS And AxMSComm1.CTSHolding = False) Then Exit Sub
                 XmitFile()
             Case MSCommLib.CommEventConstants.comEvReceive
                 lblCOMErrors.Text = "None"
@@ -1212,7 +1212,7 @@ Public Class Main
                     'The Key is to get the XOFF char and set gXonReceived = FALSE to prevent 
                     'any more data being sent to the MSCOMM1. The moment, we receive an XON,
                     'set the gXonReceived = TRUE and allow more data to be sent to MSCOMM
-                    If (gCOMHandshaking = 1) Then
+                    If (gCOMHandshaking = HS_XONXOFF) Then
                         ' Only XON and XOFF matter here; other input during a send is dropped.
                         buffstr = AxMSComm1.Input
                         For i = 0 To buffstr.Length - 1
@@ -1234,9 +1234,9 @@ Public Class Main
                 Else
                     If (lblComStatus.Text = COM_IDLE) Then
                         buffstr = AxMSComm1.Input
-                        ' With KT protocol, a Chr(18) anywhere in the chunk gets the XON character
-                        ' back, and the chunk is still processed below.
-                        If ((gKTProtocol = True) AndAlso (buffstr.IndexOf(Chr(18)) >= 0)) Then
+                        ' With KT protocol, a tape start character anywhere in the chunk gets the XON
+                        ' character back, and the chunk is still processed below.
+                        If ((gKTProtocol = True) AndAlso (buffstr.IndexOf(DNC_TAPESTRT) >= 0)) Then
                             AxMSComm1.Output = Chr(gXonChar) & ""
                         End If
 
@@ -1292,7 +1292,7 @@ Public Class Main
 
             Case MSCommLib.CommEventConstants.comEvCTS
                 ' CTS is acted on only with hardware handshaking.
-                If gCOMHandshaking <> 2 Then Exit Select
+                If gCOMHandshaking <> HS_RTSCTS Then Exit Select
                 If (AxMSComm1.CTSHolding = True) Then
                     'Resume Transmitting
                     If (lblComStatus.Text = COM_SEND) Then
