@@ -44,12 +44,8 @@ Public Class Main
     ''' </summary>
     Private Sub UpgradeSettingsXML()
         Dim xdoc As XmlDocument
-        Dim xnode As XmlNode
-        Dim xroot As XmlNode
-        Dim szCur As String
 
         xdoc = New XmlDocument
-        szCur = "Version 1.50  (05/12/2015)"
         If (Not System.IO.File.Exists(AppDataPath & CfgFName)) Then
             'Copy the default file to ALL USERS Folder
             System.IO.File.Copy(Application.StartupPath & "\" & CfgFName, AppDataPath & CfgFName)
@@ -57,10 +53,6 @@ Public Class Main
 
         'Open the Settings.XML file for Read/Write
         xdoc.Load(AppDataPath & CfgFName)
-
-        'Get to the User Settings Node
-        xroot = xdoc.SelectSingleNode("//config")
-        xnode = xdoc.SelectSingleNode("//config/Version")
     End Sub
 
     ''' <summary>
