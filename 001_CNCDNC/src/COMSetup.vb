@@ -93,13 +93,13 @@ Public Class COMSetup
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Close()
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-    Dim y As XmlDocument
-    Dim n As XmlNode
+        Dim xdoc As XmlDocument
+        Dim xnode As XmlNode
         ' Only No aborts. Yes falls through to the validation checks.
         If MsgBox("Saving these Settings will effect your Communications Configuration!  Press Yes to Save?", MsgBoxStyle.Question Or MsgBoxStyle.Critical Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Sub
@@ -135,22 +135,22 @@ Public Class COMSetup
         End If
         ' The globals are updated as each node is written, so an exception partway leaves some
         ' globals changed while the file on disk keeps its old values.
-        y = New XmlDocument
-        y.Load(AppDataPath & CfgFName)
+        xdoc = New XmlDocument
+        xdoc.Load(AppDataPath & CfgFName)
         ' An empty selection (a stored value not in its list) keeps the stored value.
         If cbPort.SelectedIndex >= 0 Then gCOMPort = cbPort.SelectedItem
         ' Every config/... node must already exist in the file, because SelectSingleNode returns
         ' Nothing for a missing node and setting InnerText on it then throws.
-        n = y.SelectSingleNode("config/COMPort")
-        n.InnerText = gCOMPort
+        xnode = xdoc.SelectSingleNode("config/COMPort")
+        xnode.InnerText = gCOMPort
         If cbBaud.SelectedIndex >= 0 Then gCOMBaud = cbBaud.SelectedItem
         If cbParity.SelectedIndex >= 0 Then gCOMParity = Mid(cbParity.SelectedItem, 1, 1)
         If cbData.SelectedIndex >= 0 Then gCOMData = cbData.SelectedItem
         If cbStop.SelectedIndex >= 0 Then gCOMStop = cbStop.SelectedItem
         ' Produces e.g. "9600,E,8,1".
         gCOMSettings = gCOMBaud.ToString & "," & gCOMParity & "," & gCOMData.ToString & "," & gCOMStop.ToString
-        n = y.SelectSingleNode("config/COMSettings")
-        n.InnerText = gCOMSettings
+        xnode = xdoc.SelectSingleNode("config/COMSettings")
+        xnode.InnerText = gCOMSettings
         ' K&T is stored as handshaking 1 (Xon/Xoff) with KTProtocol True. Load maps that pair back
         ' to list index 3.
         If (cbHandshake.SelectedIndex = HS_KANDT) Then
@@ -160,65 +160,65 @@ Public Class COMSetup
             gCOMHandshaking = cbHandshake.SelectedIndex
             gKTProtocol = False
         End If
-        n = y.SelectSingleNode("config/COMHandshaking")
-        n.InnerText = gCOMHandshaking
-        n = y.SelectSingleNode("config/KTProtocol")
+        xnode = xdoc.SelectSingleNode("config/COMHandshaking")
+        xnode.InnerText = gCOMHandshaking
+        xnode = xdoc.SelectSingleNode("config/KTProtocol")
         ' The Boolean is written as "True" or "False".
-        n.InnerText = gKTProtocol
+        xnode.InnerText = gKTProtocol
         gFilePath = txtPath.Text
-        n = y.SelectSingleNode("config/FileListPath")
-        n.InnerText = gFilePath
+        xnode = xdoc.SelectSingleNode("config/FileListPath")
+        xnode.InnerText = gFilePath
         gRcvFilePath = txtRcvFilePath.Text
-        n = y.SelectSingleNode("config/RcvFilePath")
-        n.InnerText = gRcvFilePath
+        xnode = xdoc.SelectSingleNode("config/RcvFilePath")
+        xnode.InnerText = gRcvFilePath
         gPDFFilePath = txtPDFPath.Text
-        n = y.SelectSingleNode("config/PDFFilePath")
-        n.InnerText = gPDFFilePath
+        xnode = xdoc.SelectSingleNode("config/PDFFilePath")
+        xnode.InnerText = gPDFFilePath
         gCOMEOB = Convert.ToInt32(nudEOB.Value)
-        n = y.SelectSingleNode("config/COMEOB")
-        n.InnerText = gCOMEOB
+        xnode = xdoc.SelectSingleNode("config/COMEOB")
+        xnode.InnerText = gCOMEOB
         gCOMEobDelay = Convert.ToInt32(nudEOBDelay.Value)
-        n = y.SelectSingleNode("config/COMEOBDelay")
-        n.InnerText = gCOMEobDelay
+        xnode = xdoc.SelectSingleNode("config/COMEOBDelay")
+        xnode.InnerText = gCOMEobDelay
         ' The byte conversion cannot overflow, because these controls allow at most 128.
         gXonChar = Convert.ToByte(nudXon.Value)
-        n = y.SelectSingleNode("config/COMXonChar")
-        n.InnerText = gXonChar
+        xnode = xdoc.SelectSingleNode("config/COMXonChar")
+        xnode.InnerText = gXonChar
         gXoffChar = Convert.ToByte(nudXoff.Value)
-        n = y.SelectSingleNode("config/COMXoffChar")
-        n.InnerText = gXoffChar
+        xnode = xdoc.SelectSingleNode("config/COMXoffChar")
+        xnode.InnerText = gXoffChar
         gRemoteInputChar = Convert.ToByte(nudRemoteInput.Value)
-        n = y.SelectSingleNode("config/COMRemoteInputChar")
-        n.InnerText = gRemoteInputChar
+        xnode = xdoc.SelectSingleNode("config/COMRemoteInputChar")
+        xnode.InnerText = gRemoteInputChar
         gRcvFileTimeout = Convert.ToInt32(nudTimeout.Value)
-        n = y.SelectSingleNode("config/RcvFileTimeout")
-        n.InnerText = gRcvFileTimeout
+        xnode = xdoc.SelectSingleNode("config/RcvFileTimeout")
+        xnode.InnerText = gRcvFileTimeout
         gDirectIn = cbDirectIn.Checked
-        n = y.SelectSingleNode("config/DirectIn")
-        n.InnerText = gDirectIn
+        xnode = xdoc.SelectSingleNode("config/DirectIn")
+        xnode.InnerText = gDirectIn
         gRemoteRequest = cbRemoteReq.Checked
-        n = y.SelectSingleNode("config/RemoteRequest")
-        n.InnerText = gRemoteRequest
+        xnode = xdoc.SelectSingleNode("config/RemoteRequest")
+        xnode.InnerText = gRemoteRequest
         ' When the option is unchecked, the stored program numbers are left unchanged in both the
         ' globals and the file.
         If cbRemoteReq.Checked Then 'Remote Request File ON. 
             gRemoteReqProgram = txtRRProgram.Text
-            n = y.SelectSingleNode("config/RemoteReqProgram")
-            n.InnerText = gRemoteReqProgram
+            xnode = xdoc.SelectSingleNode("config/RemoteReqProgram")
+            xnode.InnerText = gRemoteReqProgram
             gRRErrorProgram = txtRRErrProg.Text  'Set Remote Request Error Program. 
-            n = y.SelectSingleNode("config/RRErrorProgram")
-            n.InnerText = gRRErrorProgram
+            xnode = xdoc.SelectSingleNode("config/RRErrorProgram")
+            xnode.InnerText = gRRErrorProgram
         End If
         gNCEditor = txtFileEditor.Text
-        n = y.SelectSingleNode("config/NCEditor")
-        n.InnerText = gNCEditor
-        y.Save(AppDataPath & CfgFName) 'Save to Configuration File.
+        xnode = xdoc.SelectSingleNode("config/NCEditor")
+        xnode.InnerText = gNCEditor
+        xdoc.Save(AppDataPath & CfgFName) 'Save to Configuration File.
         ' The caller sees OK only after a successful save. The Cancel button returns Cancel.
         Me.DialogResult = DialogResult.OK 'Get Back to Main Form.
         Me.Close()
     End Sub
 
-    Private Sub btnPath_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSrcPath.Click
+    Private Sub btnSrcPath_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSrcPath.Click
         FolderBrowserDialog1.Description = "Select NC File Folder" 'Change Dialog Title.
         FolderBrowserDialog1.SelectedPath = txtPath.Text 'Set to current Folder
         If FolderBrowserDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then 'Get New Path.

@@ -1172,8 +1172,8 @@ Public Class Main
     End Sub
 
     Private Sub mnuLicense_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLicense.Click
-        Dim xFrmLoading As New frmLicensing
-        xFrmLoading.ShowDialog()
+        Dim frmLicense As New frmLicensing
+        frmLicense.ShowDialog()
     End Sub
 
     ''' <summary>

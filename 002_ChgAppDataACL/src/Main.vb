@@ -15,7 +15,7 @@ Module Main
         End Try
 
         Try
-            ChangeAppDataPersissions(strName, True)
+            ChangeAppDataPermissions(strName, True)
         Catch ex As Exception
             MsgBox("Error changing CommonAppData Folder Permissions!  " & ex.Message)
         End Try
@@ -32,17 +32,17 @@ Module Main
 
     End Sub
 
-    Private Sub ChangeAppDataPersissions(ByVal AppDataPath As String, ByVal allUsers As Boolean)
+    Private Sub ChangeAppDataPermissions(ByVal AppDataPath As String, ByVal allUsers As Boolean)
         Dim everyone As System.Security.Principal.SecurityIdentifier = New System.Security.Principal.SecurityIdentifier(System.Security.Principal.WellKnownSidType.WorldSid, Nothing)
         Dim directoryInfo As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(AppDataPath)
-        Dim directorySecuritty As System.Security.AccessControl.DirectorySecurity = directoryInfo.GetAccessControl()
+        Dim directorySecurity As System.Security.AccessControl.DirectorySecurity = directoryInfo.GetAccessControl()
         Dim allow As System.Security.AccessControl.AccessRule = New System.Security.AccessControl.FileSystemAccessRule(everyone, System.Security.AccessControl.FileSystemRights.Modify, System.Security.AccessControl.InheritanceFlags.ContainerInherit Or System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.InheritOnly, System.Security.AccessControl.AccessControlType.Allow)
         Dim result As Boolean
-        directorySecuritty.ModifyAccessRule(System.Security.AccessControl.AccessControlModification.Add, allow, result)
+        directorySecurity.ModifyAccessRule(System.Security.AccessControl.AccessControlModification.Add, allow, result)
 
         ' Update the Directory Information with the modified Directory 
         ' Security Information
-        directoryInfo.SetAccessControl(directorySecuritty)
+        directoryInfo.SetAccessControl(directorySecurity)
     End Sub
 
 End Module
